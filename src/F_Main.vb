@@ -8,6 +8,27 @@ Public Class F_Main
     ''' </summary>
     Dim pAcadAppCOM As Autodesk.AutoCAD.Interop.AcadApplication = Nothing
 
+    Private Sub CMD_StartAutoCAD_Click(sender As System.Object, e As System.EventArgs) Handles CMD_StartAutoCAD.Click
+        Try
+            Me.Cursor = Cursors.WaitCursor
+
+            ' connect to a running AutoCAD, else start a new one
+            Dim pAcadApp As Autodesk.AutoCAD.Interop.AcadApplication
+            If Process.GetProcessesByName(IO.Path.GetFileNameWithoutExtension(AcProcessName)).Length > 0 Then
+                pAcadApp = Marshal.GetActiveObject(AcActiveAppID)
+            Else
+                pAcadApp = CreateObject(AcActiveAppID)
+            End If
+            pAcadApp.Visible = True
+            pAcadAppCOM = pAcadApp
+        Catch ex As Exception
+            MsgBox("Unknown error while starting AutoCAD." & vbNewLine & ex.Message & vbNewLine & ex.StackTrace)
+        End Try
+
+        Me.Cursor = Cursors.Default
+
+    End Sub
+
     Private Sub CMD_OpenDrawing_Click(sender As System.Object, e As System.EventArgs) Handles CMD_OpenDrawing.Click
         If pAcadAppCOM Is Nothing Then
             MsgBox("Please start AutoCAD first")
