@@ -1,4 +1,11 @@
 Public Class F_MainTests
+    Implements IDisposable
+
+    Private ReadOnly sTempDir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        IO.Directory.Delete(sTempDir, True)
+    End Sub
 
     ''' <summary>
     ''' Clicks the named button of the shown form and returns the text of the message box that the
@@ -32,6 +39,25 @@ Public Class F_MainTests
         Return pForm
     End Function
 
+    ''' <summary>Writes an ASCII DXF whose ENTITIES section holds one entity per given type and subclass.</summary>
+    Private Function WriteDxf(sName As String, ParamArray lEntities As String()()) As String
+        Dim lLines As New List(Of String) From {"0", "SECTION", "2", "ENTITIES"}
+        For Each lEntity As String() In lEntities
+            lLines.AddRange({"0", lEntity(0), "100", "AcDbEntity", "8", "0", "100", lEntity(1)})
+        Next
+        lLines.AddRange({"0", "ENDSEC", "0", "EOF"})
+        Dim sFileName As String = IO.Path.Combine(sTempDir, sName)
+        IO.File.WriteAllLines(sFileName, lLines)
+        Return sFileName
+    End Function
+
+    ''' <summary>Starts AutoCAD, types the file name and clicks "Load drawing"; returns its message.</summary>
+    Private Shared Function StartAndLoad(pForm As F_Main, sFileName As String) As String
+        Assert.Null(ClickAndReadMsgBox(pForm, "CMD_StartAutoCAD"))
+        pForm.Controls("TXT_DrawingFileName").Text = sFileName
+        Return ClickAndReadMsgBox(pForm, "CMD_OpenDrawing")
+    End Function
+
     <Fact>
     Public Sub BeforeStart_LoadAndAnalyseAskToStartAutoCAD()
         Using pForm As F_Main = ShowMain()
@@ -40,6 +66,59 @@ Public Class F_MainTests
             Assert.StartsWith("Please start AutoCAD first", ClickAndReadMsgBox(pForm, "CMD_OpenDrawing"))
             Assert.StartsWith("Please start AutoCAD first", ClickAndReadMsgBox(pForm, "CMD_EvalDrawing"))
             Assert.Equal("as it was", pForm.Controls("TXT_DrawingInfo").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StartAutoCAD_ThenAnalyseAsksForADrawing()
+        Using pForm As F_Main = ShowMain()
+            Assert.Null(ClickAndReadMsgBox(pForm, "CMD_StartAutoCAD"))
+            Assert.Equal("Please load a drawing into AutoCAD.", ClickAndReadMsgBox(pForm, "CMD_EvalDrawing"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LoadDrawing_OpensDxf()
+        Dim sFileName As String = WriteDxf("plan.dxf", {"LINE", "AcDbLine"})
+        Using pForm As F_Main = ShowMain()
+            Assert.Equal("File '" & sFileName & "' opened and active", StartAndLoad(pForm, sFileName))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LoadDrawing_RejectsEmptyMissingForeignAndUnreadableFiles()
+        Dim sMissing As String = IO.Path.Combine(sTempDir, "missing.dxf")
+        Dim sText As String = IO.Path.Combine(sTempDir, "notes.txt")
+        IO.File.WriteAllText(sText, "notes")
+        Dim sDwg As String = IO.Path.Combine(sTempDir, "binary.dwg")
+        IO.File.WriteAllBytes(sDwg, {&H41, &H43, &H31, &H30, &H32, &H37, 0, 0, 1, &HFF})
+        Using pForm As F_Main = ShowMain()
+            Assert.Equal("No filename defined.", StartAndLoad(pForm, "  "))
+            Assert.Equal("File does not exist: '" & sMissing & "'", StartAndLoad(pForm, sMissing))
+            Assert.Equal("File '" & sText & "' is not DXF- or DWG-file.", StartAndLoad(pForm, sText))
+            Assert.StartsWith("Unknown error while opening a drawing.", StartAndLoad(pForm, sDwg))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnalyseActiveDrawing_CountsEntitiesPerObjectName()
+        Dim sFileName As String = WriteDxf("plan.dxf", {"LINE", "AcDbLine"}, {"CIRCLE", "AcDbCircle"}, {"LINE", "AcDbLine"})
+        Using pForm As F_Main = ShowMain()
+            StartAndLoad(pForm, sFileName)
+            Assert.Null(ClickAndReadMsgBox(pForm, "CMD_EvalDrawing"))
+            Dim sInfo As String = pForm.Controls("TXT_DrawingInfo").Text
+            Assert.StartsWith(sFileName & vbNewLine, sInfo)
+            Assert.Contains("AcDbLine .... 2" & vbNewLine, sInfo)
+            Assert.Contains("AcDbCircle .... 1" & vbNewLine, sInfo)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnalyseActiveDrawing_ReportsAnEmptyModelSpace()
+        Using pForm As F_Main = ShowMain()
+            StartAndLoad(pForm, WriteDxf("empty.dxf"))
+            Assert.Null(ClickAndReadMsgBox(pForm, "CMD_EvalDrawing"))
+            Assert.EndsWith("0 objects found", pForm.Controls("TXT_DrawingInfo").Text)
         End Using
     End Sub
 End Class
