@@ -1,8 +1,6 @@
 ' Stand-in for AutoCAD, driven over COM by F_Main: AutoCAD, a CAD system, can't be had here.
 ' It holds only the members that F_Main calls. Documents.Open reads the ENTITIES section of an
 ' ASCII DXF file; any file it can't read so, a binary DWG among them, makes it throw.
-Imports System.Collections.Generic
-Imports System.IO
 
 Namespace Autodesk.AutoCAD.Interop
 
